@@ -44,8 +44,11 @@ Partial Public Class form1
             With Me.PictureBox1
                 .Width = Me.PictureBox1.Width
                 .Height = Me.PictureBox1.Height
-                ' Image.FromFile keeps the file locked until the image is disposed.
-                .Image = Image.FromFile(OpenFileDialog1.FileName)
+                ' Image.FromFile keeps the file locked until the image is disposed, so a 32-bit copy is
+                ' shown and the file is let go. Mono paints nothing for the 24-bit image of a BMP or JPEG.
+                Using fileImage As Image = Image.FromFile(OpenFileDialog1.FileName)
+                    .Image = New Bitmap(fileImage)
+                End Using
                 .SizeMode = PictureBoxSizeMode.Normal
                 ' Sizing the box to the image in Normal mode makes mouse coordinates equal image
                 ' pixel coordinates.

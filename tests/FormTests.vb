@@ -94,6 +94,12 @@ Public Class FormTests
         Assert.Equal(New Size(200, 150), form.PictureBox1.Size)
         Assert.Equal(PictureBoxSizeMode.Normal, form.PictureBox1.SizeMode)
         Assert.True(form.btnCrop.Enabled And form.btnUndo.Enabled)
+        ' What the screen shows over the picture box, not just what it holds.
+        form.Refresh()
+        Using shot As New Bitmap(200, 150), g As Graphics = Graphics.FromImage(shot)
+            g.CopyFromScreen(form.PictureBox1.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+            Assert.Equal({Red, Blue, Lime, Yellow}, Colors(shot, New Point(50, 30), New Point(150, 30), New Point(50, 110), New Point(150, 110)))
+        End Using
     End Sub
 
     <Fact>
