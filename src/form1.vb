@@ -55,6 +55,8 @@ Partial Public Class form1
                 .Width = PictureBox1.Image.Width
                 .Height = PictureBox1.Image.Height
             End With
+            ' No crop has been made on this picture yet, so Undo has nothing to put back.
+            imgUndo = Nothing
         End If
         Me.PictureBox1.Visible = True
         Me.btnCrop.Enabled = True
@@ -93,6 +95,8 @@ Partial Public Class form1
     Private Sub PictureBox1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp
         Cursor.Clip = Nothing
         sel_tracking = False
+        ' Drawing the last frame again erases it.
+        ControlPaint.DrawReversibleFrame(New Rectangle(Me.m_RubberPoint1.X, Me.m_RubberPoint1.Y, -(Me.m_RubberPoint1.X - Me.m_RubberPoint2.X), -(Me.m_RubberPoint1.Y - Me.m_RubberPoint2.Y)), Me.BackColor, FrameStyle.Dashed)
         Me.txtEndX.Text = e.X.ToString
         Me.txtEndY.Text = e.Y.ToString
         Me.upX = e.X
@@ -122,6 +126,7 @@ Partial Public Class form1
             'no picture loaded for clearing
         Else
             Me.PictureBox1.Image.Dispose()
+            Me.PictureBox1.Image = Nothing
             Me.PictureBox1.Visible = False
             Me.txtStartX.Text = ""
             Me.txtStartY.Text = ""
@@ -139,10 +144,10 @@ Partial Public Class form1
         imgUndo = Me.PictureBox1.Image
         btnUndo.Enabled = True
 
-        ' When both coordinates differ, the corners are swapped so the upper-left holds the
-        ' smaller values. For example, down (120,80) and up (40,30) give upper-left (40,30) and
+        ' The corners are swapped so the upper-left holds the smaller values, equal ones
+        ' included. For example, down (120,80) and up (40,30) give upper-left (40,30) and
         ' lower-right (120,80).
-        If (Me.downX > Me.upX And Me.downY > Me.upY) Then
+        If (Me.downX >= Me.upX And Me.downY >= Me.upY) Then
             Me.upperLeftX = Me.upX
             Me.upperLeftY = Me.upY
             Me.lowerRightX = Me.downX
@@ -174,14 +179,16 @@ Partial Public Class form1
         Me.txtHeight.Text = (Me.lowerRightY - Me.upperLeftY).ToString
 
         Dim crop As New Rectangle(CInt(txtStartX.Text), CInt(txtStartY.Text), CInt(txtEndX.Text), CInt(txtEndY.Text))
-        ' A click with no drag gives a zero width or height, and the Bitmap constructor throws on
-        ' that.
+        ' A click with no drag gives a zero width or height, which the Bitmap constructor refuses,
+        ' and with no picture there is nothing to crop, so nothing is done then.
+        If (PictureBox1.Image Is Nothing Or Me.lowerRightX = Me.upperLeftX Or Me.lowerRightY = Me.upperLeftY) Then Exit Sub
         Dim cropped As New Bitmap(CInt(txtWidth.Text), CInt(txtHeight.Text))
         Dim g As Graphics = Graphics.FromImage(cropped)
 
         ' The source region is drawn at the bitmap's origin, and anything beyond the bitmap's size
         ' is clipped.
         g.DrawImage(PictureBox1.Image, 0, 0, crop, GraphicsUnit.Pixel)
+        g.Dispose()
         Me.PictureBox1.Height = cropped.Height
         Me.PictureBox1.Width = cropped.Width
         Me.PictureBox1.Image = cropped
@@ -198,6 +205,7 @@ Partial Public Class form1
     End Sub
     Dim imgUndo As Image
     Private Sub btnUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUndo.Click
+        If (imgUndo Is Nothing) Then Exit Sub
         Me.PictureBox1.Image = imgUndo
         Me.PictureBox1.Height = imgUndo.Height
         Me.PictureBox1.Width = imgUndo.Width

@@ -136,6 +136,17 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub CropAfterAClickWithNoDragKeepsThePicture()
+        OpenWith(picturePath, "Open")
+        Dim opened As Image = form.PictureBox1.Image
+        Drag(30, 20, 30, 20)
+        form.btnCrop.PerformClick()
+
+        Assert.Same(opened, form.PictureBox1.Image)
+        Assert.True(form.btnCrop.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub UndoBringsBackThePictureFromBeforeTheCrop()
         OpenWith(picturePath, "Open")
         Dim opened As Image = form.PictureBox1.Image
@@ -151,6 +162,19 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub UndoBeforeAnyCropOfTheOpenedPictureKeepsIt()
+        OpenWith(picturePath, "Open")
+        form.btnUndo.PerformClick()
+        Drag(30, 20, 150, 120)
+        form.btnCrop.PerformClick()
+        OpenWith(picturePath, "Open")
+        Dim opened As Image = form.PictureBox1.Image
+        form.btnUndo.PerformClick()
+
+        Assert.Same(opened, form.PictureBox1.Image)
+    End Sub
+
+    <Fact>
     Public Sub ClearDisposesThePictureAndHidesTheBox()
         OpenWith(picturePath, "Open")
         Dim opened As Image = form.PictureBox1.Image
@@ -160,6 +184,9 @@ Public Class FormTests
         Assert.Throws(Of ArgumentException)(Function() opened.Width)
         Assert.False(form.PictureBox1.Visible)
         Assert.Equal({"", "", "", ""}, Boxes().Take(4))
+        ' Crop stays enabled and finds no picture left to cut.
+        form.btnCrop.PerformClick()
+        Assert.Null(form.PictureBox1.Image)
     End Sub
 
     <Fact>
